@@ -1,0 +1,115 @@
+' Stand-in for the host program: the active data, read from a CSV file. Library WORK, member the
+' file's name without its extension; the header line names the columns.
+Public Class CsvData
+    Implements ISASTaskConsumer, ISASTaskData, ISASTaskDataAccessor
+
+    Private ReadOnly _member As String
+    Private ReadOnly _columns As New List(Of CsvColumn)
+
+    Public Sub New(ByVal path As String)
+        _member = IO.Path.GetFileNameWithoutExtension(path)
+        Dim lines = File.ReadAllLines(path)
+        If lines.Length = 0 Then Throw New InvalidDataException(path & " has no header line")
+        Dim names = lines(0).Split(","c)
+        Dim rows = lines.Skip(1).Where(Function(l) l.Trim() <> "").Select(Function(l) l.Split(","c)).ToList()
+        For i As Integer = 0 To names.Length - 1
+            Dim index = i
+            Dim values = rows.Select(Function(r) If(index < r.Length, r(index).Trim(), "")).Where(Function(v) v <> "").ToList()
+            Dim number As Double
+            Dim numeric = values.All(Function(v) Double.TryParse(v, NumberStyles.Float, CultureInfo.InvariantCulture, number))
+            Dim length = If(numeric, 8, values.Select(Function(v) v.Length).DefaultIfEmpty(0).Max())
+            _columns.Add(New CsvColumn(names(i).Trim(), If(numeric, VariableGroup.Numeric, VariableGroup.Character), length))
+        Next
+    End Sub
+
+    Public ReadOnly Property ActiveData As ISASTaskData Implements ISASTaskConsumer.ActiveData
+        Get
+            Return Me
+        End Get
+    End Property
+
+    Public ReadOnly Property Library As String Implements ISASTaskData.Library
+        Get
+            Return "WORK"
+        End Get
+    End Property
+
+    Public ReadOnly Property Member As String Implements ISASTaskData.Member
+        Get
+            Return _member
+        End Get
+    End Property
+
+    Public ReadOnly Property Accessor As ISASTaskDataAccessor Implements ISASTaskData.Accessor
+        Get
+            Return Me
+        End Get
+    End Property
+
+    ' The file is read whole when the data is made, so the columns stay readable after Close.
+    Public Sub Open() Implements ISASTaskDataAccessor.Open
+    End Sub
+
+    Public Sub Close() Implements ISASTaskDataAccessor.Close
+    End Sub
+
+    Public ReadOnly Property ColumnCount As Integer Implements ISASTaskDataAccessor.ColumnCount
+        Get
+            Return _columns.Count
+        End Get
+    End Property
+
+    Public Function ColumnInfoByIndex(ByVal index As Integer) As ISASTaskDataColumn Implements ISASTaskDataAccessor.ColumnInfoByIndex
+        Return _columns(index)
+    End Function
+
+    Public Function ColumnInfoByName(ByVal name As String) As ISASTaskDataColumn Implements ISASTaskDataAccessor.ColumnInfoByName
+        Return _columns.FirstOrDefault(Function(c) c.Name = name)
+    End Function
+
+End Class
+
+Public Class CsvColumn
+    Implements ISASTaskDataColumn
+
+    Private ReadOnly _name As String
+    Private ReadOnly _group As VariableGroup
+    Private ReadOnly _length As Integer
+
+    Public Sub New(ByVal name As String, ByVal group As VariableGroup, ByVal length As Integer)
+        _name = name
+        _group = group
+        _length = length
+    End Sub
+
+    Public ReadOnly Property Name As String Implements ISASTaskDataColumn.Name
+        Get
+            Return _name
+        End Get
+    End Property
+
+    Public ReadOnly Property Label As String Implements ISASTaskDataColumn.Label
+        Get
+            Return ""
+        End Get
+    End Property
+
+    Public ReadOnly Property Format As String Implements ISASTaskDataColumn.Format
+        Get
+            Return ""
+        End Get
+    End Property
+
+    Public ReadOnly Property Length As Integer Implements ISASTaskDataColumn.Length
+        Get
+            Return _length
+        End Get
+    End Property
+
+    Public ReadOnly Property Group As VariableGroup Implements ISASTaskDataColumn.Group
+        Get
+            Return _group
+        End Get
+    End Property
+
+End Class

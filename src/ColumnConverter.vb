@@ -27,7 +27,8 @@ Public Class ColumnConverter
         'Instantiate and set the task form
         Dim form As New ColumnConverterForm(_settings)
         form.Consumer = Consumer
-        form.TaskModel = _settings
+        ' The form works on a copy of the settings, made through their saved form.
+        form.TaskModel = New XmlSerializer(GetType(ColumnConverterSettings)).Deserialize(New StringReader(GetXmlState()))
 
         If DialogResult.OK = form.ShowDialog(Owner) Then
             ' The form's model replaces the stored settings only on OK, so cancelling keeps the

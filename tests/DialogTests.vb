@@ -24,4 +24,18 @@ Public Class DialogTests
             End Sub, "btnOK")
     End Sub
 
+    <Fact>
+    Public Sub CancelKeepsTheSettingsAndRunTakesTheChange()
+        Dim task = NewTask()
+        task.RestoreStateFromXml(TaskTests.Saved("opened", "Character", "MMDDYYYY", "a", "SAS Date", "DD-MON-YYYY", ""))
+        Dim before = task.GetXmlState()
+        Dim rename As Action(Of Form) = Sub(form) Control(Of TextBox)(form, "tbNewColumnName").Text = "b"
+        Assert.Equal(ShowResult.Canceled, ShowWith(task, rename, "btnCancel"))
+        Assert.Equal(before, task.GetXmlState())
+        Assert.Contains("format 'a'n date11.;", task.GetSasCode())
+        Assert.Equal(ShowResult.RunNow, ShowWith(task, rename, "btnOK"))
+        Assert.Contains("<NewColumnName>b</NewColumnName>", task.GetXmlState())
+        Assert.Contains("format 'b'n date11.;", task.GetSasCode())
+    End Sub
+
 End Class

@@ -321,75 +321,75 @@ Public Class ColumnConverterSettings
 
         If _cbInputType = "Character" And _cbOutputType = "SAS Date Time" Then
             sasCode.AppendFormat("compress_date = compress(" & ColumnToConvert & ",' /-\._:,*');" & Environment.NewLine)
-            If _cbInputFormat = "YYDDMM:HH:MM:SS" Then
+            If _cbInputFormat = "YYDDMM:HH:MM:SS" Or _cbInputFormat = "YYDDMM:HH:MM" Then
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "YYMMDD:HH:MM:SS" Then
+            If _cbInputFormat = "YYMMDD:HH:MM:SS" Or _cbInputFormat = "YYMMDD:HH:MM" Then
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "MMYYDD:HH:MM:SS" Then
+            If _cbInputFormat = "MMYYDD:HH:MM:SS" Or _cbInputFormat = "MMYYDD:HH:MM" Then
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "MMDDYY:HH:MM:SS" Then
+            If _cbInputFormat = "MMDDYY:HH:MM:SS" Or _cbInputFormat = "MMDDYY:HH:MM" Then
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "DDYYMM:HH:MM:SS" Then
+            If _cbInputFormat = "DDYYMM:HH:MM:SS" Or _cbInputFormat = "DDYYMM:HH:MM" Then
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "DDMMYY:HH:MM:SS" Then
+            If _cbInputFormat = "DDMMYY:HH:MM:SS" Or _cbInputFormat = "DDMMYY:HH:MM" Then
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "YYYYDDMM:HH:MM:SS" Then
+            If _cbInputFormat = "YYYYDDMM:HH:MM:SS" Or _cbInputFormat = "YYYYDDMM:HH:MM" Then
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,1,4),4.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,7,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "YYYYMMDD:HH:MM:SS" Then
+            If _cbInputFormat = "YYYYMMDD:HH:MM:SS" Or _cbInputFormat = "YYYYMMDD:HH:MM" Then
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,1,4),4.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,5,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,7,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "MMYYYYDD:HH:MM:SS" Then
+            If _cbInputFormat = "MMYYYYDD:HH:MM:SS" Or _cbInputFormat = "MMYYYYDD:HH:MM" Then
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,3,4),4.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,7,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "MMDDYYYY:HH:MM:SS" Then
+            If _cbInputFormat = "MMDDYYYY:HH:MM:SS" Or _cbInputFormat = "MMDDYYYY:HH:MM" Then
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,5,4),4.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "DDYYYYMM:HH:MM:SS" Then
+            If _cbInputFormat = "DDYYYYMM:HH:MM:SS" Or _cbInputFormat = "DDYYYYMM:HH:MM" Then
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,3,4),4.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,7,2),2.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "DDMMYYYY:HH:MM:SS" Then
+            If _cbInputFormat = "DDMMYYYY:HH:MM:SS" Or _cbInputFormat = "DDMMYYYY:HH:MM" Then
                 sasCode.AppendFormat("substr_day = input(substr(compress_date,1,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_month = input(substr(compress_date,3,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_year = input(substr(compress_date,5,4),4.);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "DDMONYY:HH:MM:SS" Then
-                sasCode.AppendFormat("substr_day = substr(compress_date,1,2),2.);" & Environment.NewLine)
-                sasCode.AppendFormat("substr_month = substr(compress_date,3,3),2.);" & Environment.NewLine)
-                sasCode.AppendFormat("substr_year = substr(compress_date,6,2),2.);" & Environment.NewLine)
+            If _cbInputFormat = "DDMONYY:HH:MM:SS" Or _cbInputFormat = "DDMONYY:HH:MM" Then
+                sasCode.AppendFormat("substr_day = substr(compress_date,1,2);" & Environment.NewLine)
+                sasCode.AppendFormat("substr_month = substr(compress_date,3,3);" & Environment.NewLine)
+                sasCode.AppendFormat("substr_year = substr(compress_date,6,2);" & Environment.NewLine)
             End If
-            If _cbInputFormat = "DDMONYYYY:HH:MM:SS" Then
-                sasCode.AppendFormat("substr_day = substr(compress_date,1,2),4.);" & Environment.NewLine)
-                sasCode.AppendFormat("substr_month = substr(compress_date,3,3),2.);" & Environment.NewLine)
-                sasCode.AppendFormat("substr_year = substr(compress_date,6,4),2.);" & Environment.NewLine)
+            If _cbInputFormat = "DDMONYYYY:HH:MM:SS" Or _cbInputFormat = "DDMONYYYY:HH:MM" Then
+                sasCode.AppendFormat("substr_day = substr(compress_date,1,2);" & Environment.NewLine)
+                sasCode.AppendFormat("substr_month = substr(compress_date,3,3);" & Environment.NewLine)
+                sasCode.AppendFormat("substr_year = substr(compress_date,6,4);" & Environment.NewLine)
             End If
 
             If _cbInputFormat = "MMDDYY:HH:MM:SS" Or _cbInputFormat = "MMYYDD:HH:MM:SS" Or _cbInputFormat = "DDMMYY:HH:MM:SS" Or _cbInputFormat = "DDYYMM:HH:MM:SS" Or _cbInputFormat = "YYMMDD:HH:MM:SS" Or _cbInputFormat = "YYDDMM:HH:MM:SS" Then
@@ -432,18 +432,20 @@ Public Class ColumnConverterSettings
                 sasCode.AppendFormat("'" & NewColumnName & "'n = dhms(MY_MDY,substr_hour,substr_minute,substr_second);" & Environment.NewLine)
             End If
 
+            ' A month name can't reach mdy, so the DDMON date is read with date7. or date9., as the
+            ' date-only DDMONYY and DDMONYYYY layouts are.
             If _cbInputFormat = "DDMONYY:HH:MM:SS" Then
                 sasCode.AppendFormat("substr_hour = input(substr(compress_date,8,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_minute = input(substr(compress_date,10,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_second = input(substr(compress_date,12,2),2.);" & Environment.NewLine)
-                sasCode.AppendFormat("MY_MDY = mdy(substr_month,substr_day,substr_year);" & Environment.NewLine)
+                sasCode.AppendFormat("MY_MDY = input(compress(substr_day||substr_month||substr_year),date7.);" & Environment.NewLine)
                 sasCode.AppendFormat("'" & NewColumnName & "'n = dhms(MY_MDY,substr_hour,substr_minute,substr_second);" & Environment.NewLine)
             End If
             If _cbInputFormat = "DDMONYY:HH:MM" Then
                 sasCode.AppendFormat("substr_hour = input(substr(compress_date,8,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_minute = input(substr(compress_date,10,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_second = 0;" & Environment.NewLine)
-                sasCode.AppendFormat("MY_MDY = mdy(substr_month,substr_day,substr_year);" & Environment.NewLine)
+                sasCode.AppendFormat("MY_MDY = input(compress(substr_day||substr_month||substr_year),date7.);" & Environment.NewLine)
                 sasCode.AppendFormat("'" & NewColumnName & "'n = dhms(MY_MDY,substr_hour,substr_minute,substr_second);" & Environment.NewLine)
             End If
             If _cbInputFormat = "DDMONYYYY:HH:MM:SS" Then
@@ -451,14 +453,14 @@ Public Class ColumnConverterSettings
                 sasCode.AppendFormat("substr_hour = input(substr(compress_date,10,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_minute = input(substr(compress_date,12,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_second = input(substr(compress_date,14,2),2.);" & Environment.NewLine)
-                sasCode.AppendFormat("MY_MDY = mdy(substr_month,substr_day,substr_year);" & Environment.NewLine)
+                sasCode.AppendFormat("MY_MDY = input(compress(substr_day||substr_month||substr_year),date9.);" & Environment.NewLine)
                 sasCode.AppendFormat("'" & NewColumnName & "'n = dhms(MY_MDY,substr_hour,substr_minute,substr_second);" & Environment.NewLine)
             End If
             If _cbInputFormat = "DDMONYYYY:HH:MM" Then
                 sasCode.AppendFormat("substr_hour = input(substr(compress_date,10,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_minute = input(substr(compress_date,12,2),2.);" & Environment.NewLine)
                 sasCode.AppendFormat("substr_second = 0;" & Environment.NewLine)
-                sasCode.AppendFormat("MY_MDY = mdy(substr_month,substr_day,substr_year);" & Environment.NewLine)
+                sasCode.AppendFormat("MY_MDY = input(compress(substr_day||substr_month||substr_year),date9.);" & Environment.NewLine)
                 sasCode.AppendFormat("'" & NewColumnName & "'n = dhms(MY_MDY,substr_hour,substr_minute,substr_second);" & Environment.NewLine)
             End If
 
@@ -471,14 +473,14 @@ Public Class ColumnConverterSettings
             If _cbOutputFormat = "012-34-5678...represents an SSN" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & ColumnToConvert & ",$" & ColumnLength & ".);" & Environment.NewLine)
             If _cbOutputFormat = "123...excludes leading 0's" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & ColumnToConvert & "," & ColumnLength & ".);" & Environment.NewLine)
         End If
-        ' A date source is copied unchanged for any output type. Only the format statement above
-        ' changes how it is shown.
-        If _cbInputType = "SAS Date" Then sasCode.AppendFormat("'" & NewColumnName & "'n = " & ColumnToConvert & ";" & Environment.NewLine)
+        ' A date source, or a number kept as a number, is copied unchanged. Only the format statement
+        ' above changes how it is shown.
+        If _cbInputType = "SAS Date" Or _cbInputFormat = "Unformatted SAS Date" Or (_cbInputType = "Numeric" And _cbOutputType = "Numeric") Then sasCode.AppendFormat("'" & NewColumnName & "'n = " & ColumnToConvert & ";" & Environment.NewLine)
         ' datepart keeps the day and discards the time of day, so the result fits the date formats
         ' chosen above.
-        If _cbInputType = "SAS Date Time" And _cbOutputType = "SAS Date" Then sasCode.AppendFormat("'" & NewColumnName & "'n = datepart(" & ColumnToConvert & ");" & Environment.NewLine)
+        If (_cbInputType = "SAS Date Time" Or _cbInputFormat = "Unformatted SAS Date Time") And _cbOutputType = "SAS Date" Then sasCode.AppendFormat("'" & NewColumnName & "'n = datepart(" & ColumnToConvert & ");" & Environment.NewLine)
         ' The value is copied as is. The datetime format chosen above supplies the new display.
-        If _cbInputType = "SAS Date Time" And _cbOutputType = "SAS Date Time" Then sasCode.AppendFormat("'" & NewColumnName & "'n = " & ColumnToConvert & ";" & Environment.NewLine)
+        If (_cbInputType = "SAS Date Time" Or _cbInputFormat = "Unformatted SAS Date Time") And _cbOutputType = "SAS Date Time" Then sasCode.AppendFormat("'" & NewColumnName & "'n = " & ColumnToConvert & ";" & Environment.NewLine)
 
         sasCode.AppendFormat("run;" & Environment.NewLine)
         sasCode.AppendLine()

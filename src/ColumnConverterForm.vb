@@ -5,9 +5,10 @@ Imports SAS.EG.Controls
 
 
 ''' <summary>
-''' Each change handler first recomputes whether OK is enabled, then writes the new choice to
-''' _taskModel, then rebuilds the lists that depend on it. The chain runs input type, input format,
-''' output type, output format, length, and a change upstream clears what lies below.
+''' Each change handler writes the new choice to _taskModel and rebuilds the lists that depend on
+''' it. The chain runs input type, input format, output type, output format, length, and a change
+''' upstream clears what lies below. A handler that changes other controls recomputes whether OK
+''' is enabled after them; the others recompute it first.
 ''' </summary>
 Public Class ColumnConverterForm
 
@@ -210,7 +211,6 @@ Public Class ColumnConverterForm
     End Sub
 
     Private Sub cbinputType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbInputType.SelectedIndexChanged
-        UpdateControls()
         ' Only an item picked from the list reaches the model; text typed into the box is not
         ' saved by this handler. The same holds for the other combo boxes.
         _taskModel.InputType = cbInputType.SelectedItem
@@ -393,6 +393,7 @@ Public Class ColumnConverterForm
                 cbOutputType.Items.Add("SAS Date Time")
             End If
         End If
+        UpdateControls()
     End Sub
 
 
@@ -402,7 +403,6 @@ Public Class ColumnConverterForm
     ''' downstream must be picked again.
     ''' </summary>
     Private Sub cbinputFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbInputFormat.SelectedIndexChanged
-        UpdateControls()
         _taskModel.InputFormat = cbInputFormat.SelectedItem
         cbOutputType.Text = ""
         cbOutputType.Items.Clear()
@@ -474,6 +474,7 @@ Public Class ColumnConverterForm
             End If
         End If
 
+        UpdateControls()
     End Sub
 
     ''' <summary>
@@ -490,7 +491,6 @@ Public Class ColumnConverterForm
     ''' and UpdateControls requires it only for Character.
     ''' </summary>
     Private Sub cbOutputType_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbOutputType.SelectedIndexChanged
-        UpdateControls()
         _taskModel.OutputType = cbOutputType.SelectedItem
 
         'if the output type is character, update the other relevant form components
@@ -620,10 +620,10 @@ Public Class ColumnConverterForm
 
 
         End If
+        UpdateControls()
     End Sub
 
     Private Sub cbOutputFormat_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cbOutputFormat.SelectedIndexChanged
-        UpdateControls()
         _taskModel.OutputFormat = cbOutputFormat.SelectedItem
 
         'if the output format is 012-34-5678...represents an SSN, populate the other relevant form component column length with 11
@@ -633,6 +633,7 @@ Public Class ColumnConverterForm
             cbColumnLength.Text = "11"
         End If
 
+        UpdateControls()
     End Sub
 
     ''' <summary>

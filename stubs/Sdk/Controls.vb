@@ -65,9 +65,9 @@ Namespace SAS.EG.Controls
         Public Property CachePath As String
 
         Private ReadOnly _variablesTitle As New Label With {.Dock = DockStyle.Top}
-        Private ReadOnly _variables As New ListView With {.Dock = DockStyle.Fill, .View = View.Details, .MultiSelect = False, .FullRowSelect = True, .HideSelection = False}
+        Private ReadOnly _variables As New ListView With {.Name = "variables", .Dock = DockStyle.Fill, .View = View.Details, .MultiSelect = False, .FullRowSelect = True, .HideSelection = False}
         Private ReadOnly _rolesTitle As New Label With {.Dock = DockStyle.Top}
-        Private ReadOnly _roles As New TreeView With {.Dock = DockStyle.Fill, .HideSelection = False}
+        Private ReadOnly _roles As New TreeView With {.Name = "roles", .Dock = DockStyle.Fill, .HideSelection = False}
         Private ReadOnly _assign As New Button With {.Text = ">", .Width = 40}
         Private ReadOnly _remove As New Button With {.Text = "<", .Width = 40}
         Private ReadOnly _roleParams As New Dictionary(Of String, AddRoleParams)

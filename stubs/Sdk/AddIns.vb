@@ -10,10 +10,7 @@ Namespace SAS.Shared.AddIns
     Public Class InputRequiredAttribute
         Inherits Attribute
 
-        Public ReadOnly Property Resource As InputResourceType
-
         Public Sub New(ByVal resource As InputResourceType)
-            Me.Resource = resource
         End Sub
     End Class
 
@@ -22,10 +19,7 @@ Namespace SAS.Shared.AddIns
     Public Class ClassIdAttribute
         Inherits Attribute
 
-        Public ReadOnly Property ClassId As String
-
         Public Sub New(ByVal classId As String)
-            Me.ClassId = classId
         End Sub
     End Class
 

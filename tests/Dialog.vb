@@ -4,12 +4,9 @@
 ''' </summary>
 Public Module Dialog
 
-    Public Function DataPath() As String
-        Return IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.csv")
-    End Function
-
+    ''' <summary>The task on tests/data.csv, as the host stand-in opens it.</summary>
     Public Function NewTask() As ColumnConverter.ColumnConverter
-        Return New ColumnConverter.ColumnConverter() With {.Consumer = New Host.CsvData(DataPath())}
+        Return New ColumnConverter.ColumnConverter() With {.Consumer = New Host.CsvData(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "data.csv"))}
     End Function
 
     Public Function ShowWith(ByVal task As ColumnConverter.ColumnConverter, ByVal act As Action(Of Form), ByVal button As String) As ShowResult

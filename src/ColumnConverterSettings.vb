@@ -473,9 +473,11 @@ Public Class ColumnConverterSettings
             If _cbOutputFormat = "012-34-5678...represents an SSN" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & ColumnToConvert & ",$" & ColumnLength & ".);" & Environment.NewLine)
             If _cbOutputFormat = "123...excludes leading 0's" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & ColumnToConvert & "," & ColumnLength & ".);" & Environment.NewLine)
         End If
-        ' A date source, or a number kept as a number, is copied unchanged. Only the format statement
-        ' above changes how it is shown.
-        If _cbInputType = "SAS Date" Or _cbInputFormat = "Unformatted SAS Date" Or (_cbInputType = "Numeric" And _cbOutputType = "Numeric") Then sasCode.AppendFormat("'" & NewColumnName & "'n = " & ColumnToConvert & ";" & Environment.NewLine)
+        ' A date source kept as a date, or a number kept as a number, is copied unchanged. Only the
+        ' format statement above changes how it is shown.
+        If ((_cbInputType = "SAS Date" Or _cbInputFormat = "Unformatted SAS Date") And _cbOutputType = "SAS Date") Or (_cbInputType = "Numeric" And _cbOutputType = "Numeric") Then sasCode.AppendFormat("'" & NewColumnName & "'n = " & ColumnToConvert & ";" & Environment.NewLine)
+        ' A date counts days and a datetime counts seconds, so the day becomes its midnight.
+        If (_cbInputType = "SAS Date" Or _cbInputFormat = "Unformatted SAS Date") And _cbOutputType = "SAS Date Time" Then sasCode.AppendFormat("'" & NewColumnName & "'n = dhms(" & ColumnToConvert & ",0,0,0);" & Environment.NewLine)
         ' datepart keeps the day and discards the time of day, so the result fits the date formats
         ' chosen above.
         If (_cbInputType = "SAS Date Time" Or _cbInputFormat = "Unformatted SAS Date Time") And _cbOutputType = "SAS Date" Then sasCode.AppendFormat("'" & NewColumnName & "'n = datepart(" & ColumnToConvert & ");" & Environment.NewLine)

@@ -47,4 +47,11 @@ Public Class SasCodeTests
         Assert.Contains("'new'n = src;", SasCodeFor("Numeric", "Unformatted SAS Date Time", "SAS Date Time", "DDMONYYYY:HH:MM:SS"))
     End Sub
 
+    <Fact>
+    Public Sub SasDateBecomesDateTimeAtMidnight()
+        Dim code = SasCodeFor("SAS Date", "DDMMYY", "SAS Date Time", "DDMONYYYY:HH:MM:SS")
+        Assert.Contains("'new'n = dhms(src,0,0,0);", code)
+        Assert.DoesNotContain("'new'n = src;", code)
+    End Sub
+
 End Class

@@ -3,11 +3,10 @@
 Public Class CsvData
     Implements ISASTaskConsumer, ISASTaskData, ISASTaskDataAccessor
 
-    Private ReadOnly _member As String
     Private ReadOnly _columns As New List(Of CsvColumn)
 
     Public Sub New(ByVal path As String)
-        _member = IO.Path.GetFileNameWithoutExtension(path)
+        Member = IO.Path.GetFileNameWithoutExtension(path)
         Dim lines = File.ReadAllLines(path)
         If lines.Length = 0 Then Throw New InvalidDataException(path & " has no header line")
         Dim names = lines(0).Split(","c)
@@ -28,17 +27,8 @@ Public Class CsvData
         End Get
     End Property
 
-    Public ReadOnly Property Library As String Implements ISASTaskData.Library
-        Get
-            Return "WORK"
-        End Get
-    End Property
-
+    Public ReadOnly Property Library As String = "WORK" Implements ISASTaskData.Library
     Public ReadOnly Property Member As String Implements ISASTaskData.Member
-        Get
-            Return _member
-        End Get
-    End Property
 
     Public ReadOnly Property Accessor As ISASTaskDataAccessor Implements ISASTaskData.Accessor
         Get
@@ -72,44 +62,16 @@ End Class
 Public Class CsvColumn
     Implements ISASTaskDataColumn
 
-    Private ReadOnly _name As String
-    Private ReadOnly _group As VariableGroup
-    Private ReadOnly _length As Integer
+    Public ReadOnly Property Name As String Implements ISASTaskDataColumn.Name
+    Public ReadOnly Property Label As String = "" Implements ISASTaskDataColumn.Label
+    Public ReadOnly Property Format As String = "" Implements ISASTaskDataColumn.Format
+    Public ReadOnly Property Length As Integer Implements ISASTaskDataColumn.Length
+    Public ReadOnly Property Group As VariableGroup Implements ISASTaskDataColumn.Group
 
     Public Sub New(ByVal name As String, ByVal group As VariableGroup, ByVal length As Integer)
-        _name = name
-        _group = group
-        _length = length
+        Me.Name = name
+        Me.Group = group
+        Me.Length = length
     End Sub
-
-    Public ReadOnly Property Name As String Implements ISASTaskDataColumn.Name
-        Get
-            Return _name
-        End Get
-    End Property
-
-    Public ReadOnly Property Label As String Implements ISASTaskDataColumn.Label
-        Get
-            Return ""
-        End Get
-    End Property
-
-    Public ReadOnly Property Format As String Implements ISASTaskDataColumn.Format
-        Get
-            Return ""
-        End Get
-    End Property
-
-    Public ReadOnly Property Length As Integer Implements ISASTaskDataColumn.Length
-        Get
-            Return _length
-        End Get
-    End Property
-
-    Public ReadOnly Property Group As VariableGroup Implements ISASTaskDataColumn.Group
-        Get
-            Return _group
-        End Get
-    End Property
 
 End Class

@@ -108,8 +108,6 @@ Public Class ColumnConverterForm
         ' Add the role to the SASVariableSelector control. 
         varSelector.AddRole(cparams)
 
-        activeData.Accessor.Close()
-
 
         'update the variables name
         cbInputType.Text = _taskModel.InputType
@@ -136,6 +134,8 @@ Public Class ColumnConverterForm
             Catch ex As Exception
             End Try
         End If
+        ' Closed only now, since the saved column is looked up in the open data.
+        activeData.Accessor.Close()
 
         ' Run once after restoring so the OK state reflects the restored values.
         UpdateControls()

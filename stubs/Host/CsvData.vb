@@ -36,25 +36,37 @@ Public Class CsvData
         End Get
     End Property
 
-    ' The file is read whole when the data is made, so the columns stay readable after Close.
+    Private _open As Boolean
+
     Public Sub Open() Implements ISASTaskDataAccessor.Open
+        _open = True
     End Sub
 
     Public Sub Close() Implements ISASTaskDataAccessor.Close
+        _open = False
     End Sub
+
+    ' The file is read whole when the data is made, but as with the host's own data its columns
+    ' can be read only between Open and Close.
+    Private ReadOnly Property Columns As List(Of CsvColumn)
+        Get
+            If Not _open Then Throw New InvalidOperationException("The data is closed.")
+            Return _columns
+        End Get
+    End Property
 
     Public ReadOnly Property ColumnCount As Integer Implements ISASTaskDataAccessor.ColumnCount
         Get
-            Return _columns.Count
+            Return Columns.Count
         End Get
     End Property
 
     Public Function ColumnInfoByIndex(ByVal index As Integer) As ISASTaskDataColumn Implements ISASTaskDataAccessor.ColumnInfoByIndex
-        Return _columns(index)
+        Return Columns(index)
     End Function
 
     Public Function ColumnInfoByName(ByVal name As String) As ISASTaskDataColumn Implements ISASTaskDataAccessor.ColumnInfoByName
-        Return _columns.FirstOrDefault(Function(c) c.Name = name)
+        Return Columns.FirstOrDefault(Function(c) c.Name = name)
     End Function
 
 End Class

@@ -39,7 +39,8 @@ Public Class ColumnConverterForm
 
     Protected Overrides Sub OnClosed(ByVal e As System.EventArgs)
         If Me.DialogResult = Windows.Forms.DialogResult.OK Then
-
+            ' A later choice may have cleared the length box; the length it showed no longer holds.
+            If cbColumnLength.Text = "" Then _taskModel.ColumnLength = ""
         End If
         MyBase.OnClosed(e)
     End Sub

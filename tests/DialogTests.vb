@@ -66,7 +66,13 @@ Public Class DialogTests
                 Assert.Equal("012-34-5678...represents an SSN", Control(Of ComboBox)(form, "cbOutputFormat").Text)
                 Assert.Equal("11", Control(Of ComboBox)(form, "cbColumnLength").Text)
                 Assert.True(Control(Of Button)(form, "btnOK").Enabled)
-            End Sub, "btnCancel")
+                Pick(form, "cbInputFormat", "123...excludes leading 0's")
+                Assert.False(Control(Of Button)(form, "btnOK").Enabled)
+                Pick(form, "cbOutputType", "Numeric")
+                Pick(form, "cbOutputFormat", "123...excludes leading 0's")
+                Assert.Equal("", Control(Of ComboBox)(form, "cbColumnLength").Text)
+            End Sub, "btnOK")
+        Assert.Contains("'ssn'n = input(code,best.);", task.GetSasCode())
     End Sub
 
     <Fact>

@@ -209,7 +209,7 @@ Public Class ColumnConverterSettings
         End If
 
         If OutputType = "Character" Then
-            If OutputFormat = "012-34-5678...represents an SSN" Then sasCode.AppendFormat("SSN11.")
+            If OutputFormat = "012-34-5678...represents an SSN" Then sasCode.AppendFormat("$" & ColumnLength & ".")
             If OutputFormat = "012...includes leading 0's" Or OutputFormat = "123...excludes leading 0's" Then sasCode.AppendFormat("$" & ColumnLength & ".")
         End If
 
@@ -469,9 +469,12 @@ Public Class ColumnConverterSettings
         ' Reads the text column as a number, with ColumnLength as the informat width.
         If _cbInputType = "Character" And _cbOutputType = "Numeric" Then sasCode.AppendFormat("'" & NewColumnName & "'n = input(" & ColumnToConvert & ",best" & ColumnLength & ".);" & Environment.NewLine)
         If (_cbInputType = "Numeric" Or _cbInputType = "Character") And _cbOutputType = "Character" Then
-            If _cbOutputFormat = "012...includes leading 0's" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & ColumnToConvert & ",z" & ColumnLength & ".);" & Environment.NewLine)
-            If _cbOutputFormat = "012-34-5678...represents an SSN" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & ColumnToConvert & ",$" & ColumnLength & ".);" & Environment.NewLine)
-            If _cbOutputFormat = "123...excludes leading 0's" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & ColumnToConvert & "," & ColumnLength & ".);" & Environment.NewLine)
+            ' These layouts are number formats, so a text column is read as a number first.
+            Dim source As String = ColumnToConvert
+            If _cbInputType = "Character" Then source = "input(" & ColumnToConvert & ",best32.)"
+            If _cbOutputFormat = "012...includes leading 0's" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & source & ",z" & ColumnLength & ".);" & Environment.NewLine)
+            If _cbOutputFormat = "012-34-5678...represents an SSN" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & source & ",SSN11.);" & Environment.NewLine)
+            If _cbOutputFormat = "123...excludes leading 0's" Then sasCode.AppendFormat("'" & NewColumnName & "'n = put(" & source & "," & ColumnLength & ".);" & Environment.NewLine)
         End If
         ' A date source kept as a date, or a number kept as a number, is copied unchanged. Only the
         ' format statement above changes how it is shown.

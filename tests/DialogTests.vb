@@ -36,8 +36,8 @@ Public Class DialogTests
                 Pick(form, "cbOutputFormat", "012-34-5678...represents an SSN")
             End Sub, "btnOK")
         Assert.Equal(ShowResult.RunNow, result)
-        Assert.Contains("format 'ssn'n SSN11.;", task.GetSasCode())
-        Assert.Contains("'ssn'n = put(code,$11.);", task.GetSasCode())
+        Assert.Contains("format 'ssn'n $11.;", task.GetSasCode())
+        Assert.Contains("'ssn'n = put(input(code,best32.),SSN11.);", task.GetSasCode())
     End Sub
 
     <Fact>

@@ -41,6 +41,14 @@ Public Class SasCodeTests
     End Sub
 
     <Fact>
+    Public Sub CharacterOutputPutsTheNumberThroughItsLayout()
+        Assert.Contains("'new'n = put(src,SSN11.);", SasCodeFor("Numeric", "012...includes leading 0's", "Character", "012-34-5678...represents an SSN", "11"))
+        Dim code = SasCodeFor("Character", "012...includes leading 0's", "Character", "012...includes leading 0's", "8")
+        Assert.Contains("format 'new'n $8.;", code)
+        Assert.Contains("'new'n = put(input(src,best32.),z8.);", code)
+    End Sub
+
+    <Fact>
     Public Sub UnformattedNumericDatesAreCopiedOrCut()
         Assert.Contains("'new'n = src;", SasCodeFor("Numeric", "Unformatted SAS Date", "SAS Date", "DDMONYYYY"))
         Assert.Contains("'new'n = datepart(src);", SasCodeFor("Numeric", "Unformatted SAS Date Time", "SAS Date", "DDMONYYYY"))

@@ -25,19 +25,20 @@ Public Class ColumnConverter
 
     Public Overrides Function Show(ByVal Owner As IWin32Window) As ShowResult
         'Instantiate and set the task form
-        Dim form As New ColumnConverterForm(_settings)
-        form.Consumer = Consumer
-        ' The form works on a copy of the settings, made through their saved form.
-        form.TaskModel = New XmlSerializer(GetType(ColumnConverterSettings)).Deserialize(New StringReader(GetXmlState()))
+        Using form As New ColumnConverterForm(_settings)
+            form.Consumer = Consumer
+            ' The form works on a copy of the settings, made through their saved form.
+            form.TaskModel = New XmlSerializer(GetType(ColumnConverterSettings)).Deserialize(New StringReader(GetXmlState()))
 
-        If DialogResult.OK = form.ShowDialog(Owner) Then
-            ' The form's model replaces the stored settings only on OK, so cancelling keeps the
-            ' previous settings.
-            _settings = form.TaskModel
-            Return ShowResult.RunNow
-        Else
-            Return ShowResult.Canceled
-        End If
+            If DialogResult.OK = form.ShowDialog(Owner) Then
+                ' The form's model replaces the stored settings only on OK, so cancelling keeps the
+                ' previous settings.
+                _settings = form.TaskModel
+                Return ShowResult.RunNow
+            Else
+                Return ShowResult.Canceled
+            End If
+        End Using
     End Function
 
     Public Overrides Function GetSasCode() As String

@@ -152,7 +152,7 @@ Public Class ColumnConverterForm
         params.Name = colInfo.Name
         params.Label = colInfo.Label
         params.Format = colInfo.Format
-        params.Informat = colInfo.Format
+        params.Informat = colInfo.Informat
 
         params.MaxLength = colInfo.Length
         If colInfo.Group = VariableGroup.Numeric Then
@@ -438,13 +438,12 @@ Public Class ColumnConverterForm
                             cbOutputType.Items.Add("SAS Date")
                             cbOutputType.Items.Add("SAS Date Time")
                         Else
-                            ' Only Character or Numeric input with one of these date-only patterns
-                            ' yields SAS Date. Every other combination that reaches here offers
-                            ' SAS Date Time alone. For example, Numeric with "YYMM" offers SAS
-                            ' Date, and Character with "DDMMYY:HH:MM" offers SAS Date Time. SAS
-                            ' Date input with "DDMMYY" also lands in the Else branch and offers
-                            ' only SAS Date Time.
-                            If (cbInputType.Text = "Character" Or cbInputType.Text = "Numeric") _
+                            ' Only Character, Numeric or SAS Date input with one of these date-only
+                            ' patterns yields SAS Date, and SAS Date input may also become SAS Date
+                            ' Time. Every other combination that reaches here offers SAS Date Time
+                            ' alone. For example, Numeric with "YYMM" offers SAS Date, and
+                            ' Character with "DDMMYY:HH:MM" offers SAS Date Time.
+                            If (cbInputType.Text = "Character" Or cbInputType.Text = "Numeric" Or cbInputType.Text = "SAS Date") _
                             And (cbInputFormat.Text = "DDMMYY" _
                              Or cbInputFormat.Text = "DDMMYYYY" _
                              Or cbInputFormat.Text = "DDMONYY" _
@@ -466,6 +465,7 @@ Public Class ColumnConverterForm
                              Or cbInputFormat.Text = "YYMMDD" _
                              Or cbInputFormat.Text = "YYYYMMDD") Then
                                 cbOutputType.Items.Add("SAS Date")
+                                If cbInputType.Text = "SAS Date" Then cbOutputType.Items.Add("SAS Date Time")
                             Else
                                 cbOutputType.Items.Add("SAS Date Time")
                             End If

@@ -77,6 +77,7 @@ Public Class CsvColumn
     Public ReadOnly Property Name As String Implements ISASTaskDataColumn.Name
     Public ReadOnly Property Label As String = "" Implements ISASTaskDataColumn.Label
     Public ReadOnly Property Format As String = "" Implements ISASTaskDataColumn.Format
+    Public ReadOnly Property Informat As String = "" Implements ISASTaskDataColumn.Informat
     Public ReadOnly Property Length As Integer Implements ISASTaskDataColumn.Length
     Public ReadOnly Property Group As VariableGroup Implements ISASTaskDataColumn.Group
 

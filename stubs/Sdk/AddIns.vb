@@ -56,6 +56,7 @@ Namespace SAS.Shared.AddIns
         ReadOnly Property Name As String
         ReadOnly Property Label As String
         ReadOnly Property Format As String
+        ReadOnly Property Informat As String
         ReadOnly Property Length As Integer
         ReadOnly Property Group As VariableGroup
     End Interface

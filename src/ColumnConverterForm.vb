@@ -94,8 +94,7 @@ Public Class ColumnConverterForm
             Me.varSelector.AddVariable(varParms)
         Next i
 
-        ' Create a Response role to pass to the Add Role Method
-        Dim rparams As New SASVariableSelector.AddRoleParams()
+        ' Create the role to pass to the Add Role Method
         Dim cparams As New SASVariableSelector.AddRoleParams()
 
         cparams.Name = column_to_convert_Role

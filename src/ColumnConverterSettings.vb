@@ -101,8 +101,6 @@ Public Class ColumnConverterSettings
     Public Function GetSasCode(ByVal Libref As String, ByVal Member As String) As String
 
         Dim sasCode As New System.Text.StringBuilder
-        Dim delimiter As String
-        delimiter = ""
 
         sasCode.AppendLine()
         ' datestyle is set only for the three-letter order codes. The six- and eight-character

@@ -43,8 +43,7 @@ Public Class ColumnConverter
 
     Public Overrides Function GetSasCode() As String
         ' The code targets whatever data set is active when it is generated.
-        Dim sasCodeStr As String = _settings.GetSasCode(Consumer.ActiveData.Library, Consumer.ActiveData.Member)
-        Return sasCodeStr
+        Return _settings.GetSasCode(Consumer.ActiveData.Library, Consumer.ActiveData.Member)
     End Function
 
     Public Overrides Function GetXmlState() As String

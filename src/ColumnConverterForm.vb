@@ -90,8 +90,7 @@ Public Class ColumnConverterForm
             ' With zero columns the loop body never runs, the selector stays empty and OK can
             ' never be enabled.
             activeColumn = activeData.Accessor.ColumnInfoByIndex(i)
-            Dim varParms = GetVarParms(activeColumn)
-            Me.varSelector.AddVariable(varParms)
+            Me.varSelector.AddVariable(GetVarParms(activeColumn))
         Next i
 
         ' Create the role to pass to the Add Role Method

@@ -207,8 +207,7 @@ Public Class ColumnConverterSettings
         End If
 
         If OutputType = "Character" Then
-            If OutputFormat = "012-34-5678...represents an SSN" Then sasCode.AppendFormat("$" & ColumnLength & ".")
-            If OutputFormat = "012...includes leading 0's" Or OutputFormat = "123...excludes leading 0's" Then sasCode.AppendFormat("$" & ColumnLength & ".")
+            If OutputFormat = "012-34-5678...represents an SSN" Or OutputFormat = "012...includes leading 0's" Or OutputFormat = "123...excludes leading 0's" Then sasCode.AppendFormat("$" & ColumnLength & ".")
         End If
 
         sasCode.AppendFormat(";" & Environment.NewLine)
